@@ -1,0 +1,8 @@
+#!/usr/bin/env bash
+# Starts Flash-Cards under Mono with the stand-ins that Windows would give it (see README.md).
+set -eu
+here=$(cd "$(dirname "$0")" && pwd)
+documents="$HOME/Documents"
+mkdir -p "$documents"
+bash "$here/stubs/registry.sh" HKCU 'Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders' Personal "$documents"
+MONO_IOMAP=all exec mono "$here/001_FlashCardsWin32/src/bin/Debug/net48/FlashCardsWin32.exe"
