@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Stand-in for registry values that Windows and ActiveSync hold on a PC. Mono keeps its registry in
-# files (HKCU in ~/.mono/registry/CurrentUser, HKLM in /etc/mono/registry/LocalMachine); this writes
-# one value there, replacing a value of that name written before.
+# files (HKCU in ~/.mono/registry/CurrentUser, HKLM in /etc/mono/registry/LocalMachine); this sets a
+# key there to hold the one value given.
 # Usage: registry.sh HKCU|HKLM 'Key\Sub Key' name value [string|int]   (name "" is the default value)
 set -eu
 case "$1" in
@@ -12,11 +12,4 @@ esac
 dir="$root/$(printf '%s' "$2" | tr '\\' / | tr '[:upper:]' '[:lower:]')"
 value=$(printf '%s' "$4" | sed -e 's/&/\&amp;/g' -e 's/</\&lt;/g' -e 's/>/\&gt;/g')
 mkdir -p "$dir"
-touch "$dir/values.xml"
-{
-  echo "<values>"
-  grep '^<value ' "$dir/values.xml" | grep -vF "<value name=\"$3\" " || true
-  echo "<value name=\"$3\" type=\"${5:-string}\">$value</value>"
-  echo "</values>"
-} > "$dir/values.xml.new"
-mv "$dir/values.xml.new" "$dir/values.xml"
+printf '<values>\n<value name="%s" type="%s">%s</value>\n</values>\n' "$3" "${5:-string}" "$value" > "$dir/values.xml"
