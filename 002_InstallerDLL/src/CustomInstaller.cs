@@ -67,8 +67,6 @@ namespace InstallerDLL
             this.BeforeInstall += new InstallEventHandler(CustomInstaller_BeforeInstall);
             this.BeforeUninstall += new InstallEventHandler(CustomInstaller_BeforeUninstall);
             InitializeComponent();
-            this.BeforeInstall += CustomInstaller_BeforeInstall;
-            this.BeforeUninstall += CustomInstaller_BeforeUninstall;
         }
 
         /// <summary>
