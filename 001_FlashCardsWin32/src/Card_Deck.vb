@@ -64,7 +64,7 @@ Public Class CardDeck
         m_Deck.Add(Card)
         'Add Parent Ref
         Dim CID As New CardIndex
-        CID.Number = Index.Count
+        CID.Number = m_Deck.Count - 1
         Index.Insert(CardNum, CID)
     End Sub
 
