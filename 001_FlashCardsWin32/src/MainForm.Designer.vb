@@ -53,9 +53,9 @@ Partial Class MainForm
         Me.DeleteCard = New System.Windows.Forms.MenuItem
         Me.MenuItem1 = New System.Windows.Forms.MenuItem
         Me.logo = New System.Windows.Forms.PictureBox
-        Me.ctxtCut = New System.Windows.Forms.MenuItem
-        Me.ctxtCopy = New System.Windows.Forms.MenuItem
-        Me.ctxtPaste = New System.Windows.Forms.MenuItem
+        Me.ctxtCut = New System.Windows.Forms.ToolStripMenuItem
+        Me.ctxtCopy = New System.Windows.Forms.ToolStripMenuItem
+        Me.ctxtPaste = New System.Windows.Forms.ToolStripMenuItem
         Me.Question = New Flash_Cards_Textbox(Me.components)
         Me.Answer = New Flash_Cards_Textbox(Me.components)
         CType(Me.logo, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -67,6 +67,7 @@ Partial Class MainForm
         '
         'CopyPasteMenu
         '
+        Me.CopyPasteMenu.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ctxtCut, Me.ctxtCopy, Me.ctxtPaste})
         Me.CopyPasteMenu.Name = "CopyPasteMenu"
         Me.CopyPasteMenu.Size = New System.Drawing.Size(61, 4)
         '
@@ -254,23 +255,21 @@ Partial Class MainForm
         '
         'ctxtCut
         '
-        Me.ctxtCut.Index = -1
         Me.ctxtCut.Text = "Cut"
         '
         'ctxtCopy
         '
-        Me.ctxtCopy.Index = -1
         Me.ctxtCopy.Text = "Copy"
         '
         'ctxtPaste
         '
-        Me.ctxtPaste.Index = -1
         Me.ctxtPaste.Text = "Paste"
         '
         'Question
         '
         Me.Question.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Question.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.Question.ContextMenu = Nothing
         Me.Question.ContextMenuStrip = Me.CopyPasteMenu
         Me.Question.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.Question.Location = New System.Drawing.Point(12, 38)
@@ -287,6 +286,7 @@ Partial Class MainForm
         '
         Me.Answer.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
         Me.Answer.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.Answer.ContextMenu = Nothing
         Me.Answer.ContextMenuStrip = Me.CopyPasteMenu
         Me.Answer.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))
         Me.Answer.Location = New System.Drawing.Point(-2, 96)
@@ -354,9 +354,9 @@ Partial Class MainForm
     Friend WithEvents Shuffle_Cards As System.Windows.Forms.MenuItem
     Friend WithEvents NewDeck As System.Windows.Forms.MenuItem
     Friend WithEvents CopyPasteMenu As System.Windows.Forms.ContextMenuStrip
-    Friend WithEvents ctxtCut As System.Windows.Forms.MenuItem
-    Friend WithEvents ctxtCopy As System.Windows.Forms.MenuItem
-    Friend WithEvents ctxtPaste As System.Windows.Forms.MenuItem
+    Friend WithEvents ctxtCut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxtCopy As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ctxtPaste As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
 
 End Class
