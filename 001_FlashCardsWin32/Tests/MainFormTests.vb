@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 Public Class MainFormTests
     Inherits FormTest
 
@@ -191,5 +193,55 @@ Public Class MainFormTests
         LicenseDialog.Check()
         Assert.Contains("See OpenNetCF License.rtf for details", Credits)
         Assert.Contains("OpenNETCF.Desktop.Communication", LicenseText)
+    End Sub
+
+    <Fact>
+    Sub CardAddedAfterARemovalIsTheOneShown()
+        StartMainForm()
+        Dim Box As DialogAnswer = AnswerMessageBox(DialogResult.Yes)
+        Form.DeleteCard.PerformClick()
+        Box.Check()
+        Form.NewCard.PerformClick()
+        Assert.Equal("Q12", Form.Question.Text)
+        Assert.Equal("A12", Form.Answer.Text)
+        Form.OK.PerformClick()
+
+        CallPrivate("LoadDeck", WriteDeck("more.flcd", "M1", "N1"), False)
+        Assert.Equal("M1", Form.Deck.GetQuestion(Form.Deck.Count - 1))
+    End Sub
+
+    ''' <summary>
+    ''' Sends the box the message that a right click gives. Mono shows a text box's own menu (which
+    ''' ContextMenu does not return) before its ContextMenuStrip and waits for a choice there, so the
+    ''' box must have none.
+    ''' </summary>
+    Private Sub RightClick(ByVal Box As Control)
+        Const NonPublic As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Assert.True(GetType(Control).GetField("context_menu", NonPublic).GetValue(Box) Is Nothing, "The box has a menu of its own.")
+        Const WM_CONTEXTMENU As Integer = &H7B
+        Dim Args() As Object = {Message.Create(Box.Handle, WM_CONTEXTMENU, Box.Handle, New IntPtr(-1))}
+        GetType(Control).GetMethod("WndProc", NonPublic).Invoke(Box, Args)
+    End Sub
+
+    <Fact>
+    Sub ContextMenuCutsAndPastesBetweenTheBoxes()
+        StartMainForm()
+        Assert.Equal({Form.ctxtCut, Form.ctxtCopy, Form.ctxtPaste}, Form.CopyPasteMenu.Items.Cast(Of ToolStripItem)())
+        Dim Question As String = Form.Question.Text, Answer As String = Form.Answer.Text
+        Form.Editing.PerformClick()
+
+        RightClick(Form.Question)
+        Assert.True(Form.CopyPasteMenu.Visible)
+        Assert.True(Form.ctxtCut.Enabled)
+        Form.ctxtCut.PerformClick()
+        Assert.Equal("", Form.Question.Text)
+
+        Form.Answer.Focus()
+        Form.Answer.Select(Answer.Length, 0)
+        RightClick(Form.Answer)
+        Assert.True(Form.ctxtPaste.Enabled)
+        Form.ctxtPaste.PerformClick()
+        Assert.Equal(Answer & Question, Form.Answer.Text)
+        Assert.Equal(Answer & Question, Form.Deck.GetAnswer(0))
     End Sub
 End Class
