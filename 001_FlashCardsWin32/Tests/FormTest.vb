@@ -15,6 +15,7 @@ Public MustInherit Class FormTest
     ReadOnly SavedPersonal As Object = ShellFolders.GetValue("Personal")
     Protected ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     Protected Form As MainForm
+    Protected Const NonPublic As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
 
     Protected Sub StartMainForm(Optional ByVal Documents As String = Nothing)
         SetPersonal(If(Documents, Folder))
@@ -32,11 +33,11 @@ Public MustInherit Class FormTest
     End Sub
 
     Protected Function CallPrivate(ByVal Name As String, ParamArray Args() As Object) As Object
-        Return GetType(MainForm).GetMethod(Name, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Form, Args)
+        Return GetType(MainForm).GetMethod(Name, NonPublic).Invoke(Form, Args)
     End Function
 
     Protected Function PrivateField(ByVal Name As String) As Object
-        Return GetType(MainForm).GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Form)
+        Return GetType(MainForm).GetField(Name, NonPublic).GetValue(Form)
     End Function
 
     ''' <summary>
@@ -74,7 +75,7 @@ Public MustInherit Class FormTest
         Dim Box As DialogAnswer = Nothing
         Box = New DialogAnswer(Function(Open) Open.GetType().Name = "MessageBoxForm",
                                Sub(Open)
-                                   Box.Message = CStr(Open.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Open))
+                                   Box.Message = CStr(Open.GetType().GetField("msgbox_text", NonPublic).GetValue(Open))
                                    Open.DialogResult = Result
                                End Sub)
         Return Box
@@ -82,7 +83,7 @@ Public MustInherit Class FormTest
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Form IsNot Nothing Then
-            GetType(MainForm).GetField("IsDirty", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(Form, False)
+            GetType(MainForm).GetField("IsDirty", NonPublic).SetValue(Form, False)
             Form.Close()
             Form.Dispose()
         End If

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class MainFormTests
     Inherits FormTest
 
@@ -216,7 +214,6 @@ Public Class MainFormTests
     ''' box must have none.
     ''' </summary>
     Private Sub RightClick(ByVal Box As Control)
-        Const NonPublic As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
         Assert.True(GetType(Control).GetField("context_menu", NonPublic).GetValue(Box) Is Nothing, "The box has a menu of its own.")
         Const WM_CONTEXTMENU As Integer = &H7B
         Dim Args() As Object = {Message.Create(Box.Handle, WM_CONTEXTMENU, Box.Handle, New IntPtr(-1))}
