@@ -40,9 +40,14 @@ Public Class DeviceTests
     Sub LoadDeckFromDevice()
         StartMainForm()
         Assert.True(Form.LoadCardDeckDevice.Enabled)
+        Form.NEX.PerformClick()
         Assert.Equal({"phone.flcd"}, OpenOnDevice(Form.LoadCardDeckDevice))
         Assert.Equal({"P1", "P2"}, Questions())
         Assert.Equal("P1", Form.Question.Text)
+        Form.NEX.PerformClick()
+        Assert.Equal("P2", Form.Question.Text)
+        ' The copy it was loaded from is gone, so Save asks for a name.
+        Assert.Equal("", PrivateField("FileNameSave"))
     End Sub
 
     <Fact>

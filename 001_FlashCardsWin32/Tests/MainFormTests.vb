@@ -18,6 +18,11 @@ Public Class MainFormTests
         Assert.Equal(0, Form.Deck.Count)
         Assert.Equal("Question", Form.Question.Text)
         Assert.False(Form.SAnswer.Enabled)
+
+        ' A card added to the empty deck is its first.
+        Form.NewCard.PerformClick()
+        Assert.Equal(1, Form.Deck.Count)
+        Assert.Equal("Q1", Form.Question.Text)
     End Sub
 
     <Fact>
@@ -51,15 +56,23 @@ Public Class MainFormTests
         Assert.Equal({"Q1", "Q2", "Q3"}, Questions())
         Assert.Equal("Q1", Form.Question.Text)
 
-        CallPrivate("LoadDeck", WriteDeck("second.flcd", "Q4", "A4", "Q5", "A5"), False)
+        Form.NEX.PerformClick()
+        Dim Second As String = WriteDeck("second.flcd", "Q4", "A4", "Q5", "A5")
+        CallPrivate("LoadDeck", Second, False)
         Assert.Equal({"Q1", "Q2", "Q3", "Q4", "Q5"}, Questions())
+        Assert.Equal("Q1", Form.Question.Text)
+        Form.NEX.PerformClick()
+        Assert.Equal("Q2", Form.Question.Text)
 
-        ' Save Deck writes to the file loaded last.
+        ' Save Deck writes to the deck's own file, not to the one added, and keeps every character.
+        Dim Accented As String = "Caf" & ChrW(&HE9) & " " & ChrW(&H3A9)
+        Form.Deck.SetQuestion(0, Accented)
         Form.SaveDeckMnu.PerformClick()
         Assert.False(CBool(PrivateField("IsDirty")))
+        CallPrivate("LoadDeck", Second, True)
+        Assert.Equal({"Q4", "Q5"}, Questions())
         CallPrivate("LoadDeck", First, True)
-        CallPrivate("LoadDeck", Path.Combine(Folder, "second.flcd"), True)
-        Assert.Equal({"Q1", "Q2", "Q3", "Q4", "Q5"}, Questions())
+        Assert.Equal({Accented, "Q2", "Q3", "Q4", "Q5"}, Questions())
         Assert.Equal("A5", Form.Deck.GetAnswer(4))
 
         Dim Box As DialogAnswer = AnswerMessageBox(DialogResult.OK)
@@ -75,7 +88,9 @@ Public Class MainFormTests
         StartMainForm()
         Dim First As String = WriteDeck("first.flcd", "Q1", "A1", "Q2", "A2")
         CallPrivate("LoadDeck", First, True)
-        Form.Deck.SetQuestion(0, "Changed")
+        Form.Editing.PerformClick()
+        Form.Question.Text = "Changed"
+        Form.OK.PerformClick()
 
         Dim Box As DialogAnswer = AnswerMessageBox(DialogResult.Cancel)
         Form.NewDeck.PerformClick()
@@ -101,6 +116,16 @@ Public Class MainFormTests
         After.Sort()
         Assert.Equal(Before, After)
         Assert.Equal(Form.Deck.GetQuestion(0), Form.Question.Text)
+
+        ' Either card of two may come first.
+        Dim Two As String = WriteDeck("two.flcd", "Q1", "A1", "Q2", "A2")
+        Dim FirstQuestions As New HashSet(Of String)
+        For i As Integer = 1 To 30
+            CallPrivate("LoadDeck", Two, True)
+            Form.Shuffle_Cards.PerformClick()
+            FirstQuestions.Add(Form.Question.Text)
+        Next
+        Assert.Equal(2, FirstQuestions.Count)
     End Sub
 
     <Fact>
@@ -156,7 +181,9 @@ Public Class MainFormTests
         StartMainForm()
         Dim First As String = WriteDeck("first.flcd", "Q1", "A1")
         CallPrivate("LoadDeck", First, True)
-        Form.Deck.SetQuestion(0, "Changed")
+        Form.Editing.PerformClick()
+        Form.Question.Text = "Changed"
+        Form.OK.PerformClick()
 
         Dim Box As DialogAnswer = AnswerMessageBox(DialogResult.Cancel)
         Form.Close()

@@ -94,7 +94,7 @@ Public Class CardDeck
             Dim I1, I2 As CardIndex
             Dim i As Integer = 0
             For i = 0 To Index.Count - 1
-                NI = CInt(Int(Rnd() * (Index.Count - 1)))
+                NI = CInt(Int(Rnd() * Index.Count))
                 I1 = Index(NI)
                 I2 = Index(i)
                 Index(NI) = I2

@@ -257,9 +257,14 @@ Public Class MainForm
             ' that fails to parse is reported by the outer Catch and leaves the current deck and
             ' FileNameSave as they were.
             Dim NewDeck As New CardDeck
+            ' LoadXMLFile sets FileNameSave to the file read; a merge puts the deck's own back.
+            Dim DeckFileName As String = FileNameSave
             NewDeck = LoadXMLFile(FileName)
             If StartOver = True Then
                 Deck = New CardDeck
+                Me.IsDirty = False
+            Else
+                FileNameSave = DeckFileName
                 Me.IsDirty = True
             End If
             ' Errors while merging are swallowed; cards appended before the failure stay in Deck.
@@ -271,6 +276,7 @@ Public Class MainForm
             Catch
             End Try
             If Deck.Count > 0 Then
+                CurrentCard = 0
                 ShowCard(0)
             Else
                 NoCards()
@@ -295,26 +301,29 @@ Public Class MainForm
         Dim Card As New Card
         ' DOCTYPE declarations in the file are skipped rather than processed or rejected.
         Reader = New XmlTextReader(FileName) With {.DtdProcessing = DtdProcessing.Ignore}
-        Do While Reader.Read
-            Select Case Reader.NodeType
-                Case XmlNodeType.Element
-                    ' Elements are matched by name at any depth. A card is added only when its
-                    ' Answer element is read, so Question must come before Answer, and a Card
-                    ' without an Answer is dropped.
-                    If Reader.Name = "Card" Then
-                        Card = New Card
-                    ElseIf Reader.Name = "Question" Then
-                        Card.Question = ReadText(Reader)
-                    ElseIf Reader.Name = "Answer" Then
-                        Card.Answer = ReadText(Reader)
-                        Deck.AddCard(Deck.Count, Card)
-                    End If
-            End Select
-        Loop
-        Reader.Close()
-        ' Set on every successful load, including the startup help file, Add Card Deck and temp
-        ' copies from the device. A later plain Save therefore writes to whichever file was loaded
-        ' last.
+        Try
+            Do While Reader.Read
+                Select Case Reader.NodeType
+                    Case XmlNodeType.Element
+                        ' Elements are matched by name at any depth. A card is added only when its
+                        ' Answer element is read, so Question must come before Answer, and a Card
+                        ' without an Answer is dropped.
+                        If Reader.Name = "Card" Then
+                            Card = New Card
+                        ElseIf Reader.Name = "Question" Then
+                            Card.Question = ReadText(Reader)
+                        ElseIf Reader.Name = "Answer" Then
+                            Card.Answer = ReadText(Reader)
+                            Deck.AddCard(Deck.Count, Card)
+                        End If
+                End Select
+            Loop
+        Finally
+            Reader.Close()
+        End Try
+        ' Set on every successful load, including the startup help file. LoadDeck puts the deck's
+        ' own name back after Add Card Deck, and CopyToDesktop clears it after loading a temp copy
+        ' from the device, so a later plain Save writes to the file the deck was loaded from.
         FileNameSave = FileName 'This allows ME to SAVE to the same file name as the file it loaded.
         Return Deck
     End Function
@@ -424,8 +433,7 @@ Public Class MainForm
 
         DialogResult = FileDialog.ShowDialog
         If DialogResult = Windows.Forms.DialogResult.OK Then
-            ' LoadDeck shows card 0 but does not change CurrentCard, so it is reset here first.
-            ' Add Card Deck keeps the current index.
+            ' LoadDeck goes to card 0 once the file has been read.
             CurrentCard = 0
             LoadDeck(FileDialog.FileName, True)
         End If
@@ -560,7 +568,7 @@ Public Class MainForm
         Else 'this part is for SAVING the CardDeck
             Dim j As Integer
             ' Creates the file or overwrites an existing one.
-            Dim Writer As New XmlTextWriter(FileName, System.Text.Encoding.ASCII)
+            Dim Writer As New XmlTextWriter(FileName, New System.Text.UTF8Encoding(False))
             Writer.WriteProcessingInstruction("xml", "version=""1.0""")
             Writer.WriteStartElement("FlashCards")
             Writer.WriteAttributeString("Version", "2.0.0.0 Beta 2")
@@ -726,10 +734,12 @@ Public Class MainForm
         Dim NewCardOBJ As New Card
         NewCardOBJ.Question = "Q" + NewCardName.Clone
         NewCardOBJ.Answer = "A" + NewCardName.Clone
-        ' The new card is inserted right after the current one. With no cards the index is not
-        ' advanced.
+        ' The new card is inserted right after the current one. With no cards it becomes card 0,
+        ' also when NoCards has left the index at -1.
         If Deck.Count > 0 Then
             CurrentCard += 1
+        Else
+            CurrentCard = 0
         End If
 
         Deck.AddCard(CurrentCard, NewCardOBJ)
@@ -855,8 +865,11 @@ Public Class MainForm
     'This Sub is used to save a Deck to the "\My Documents\Flash-Cards\" folder on the mobile device.
     Private Sub SaveToDevice(ByVal FileName As String)
         Try
-            ' The deck is written to a temp file first. This SaveDeck call also clears IsDirty.
+            ' The deck is written to a temp file first. This SaveDeck call clears IsDirty, which is
+            ' put back, since the deck's own file is still unsaved.
+            Dim WasDirty As Boolean = Me.IsDirty
             SaveDeck(My.Computer.FileSystem.SpecialDirectories.Temp & "\" & FileName)
+            Me.IsDirty = WasDirty
             ' The temp copy is sent to the device folder and then deleted. Any failure in these
             ' steps shows the same message.
             m_rapi.CopyFileToDevice(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & FileName, "\My Documents\Flash-Cards\" & FileName, True)
@@ -1054,6 +1067,8 @@ Public Class MainForm
                 m_rapi.CopyFileFromDevice(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File, "\My Documents\Flash-Cards\" & TheoForm.File, True)
                 LoadDeck(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File, StartOver)
                 System.IO.File.Delete(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File)
+                ' A deck loaded from there has no file of its own, so Save asks for a name.
+                If FileNameSave = My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File Then FileNameSave = ""
             End If
         End If
     End Sub
