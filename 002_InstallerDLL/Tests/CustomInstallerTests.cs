@@ -122,15 +122,21 @@ namespace InstallerDLL.Tests
         }
 
         [Fact]
-        public void MissingSourceFolderWritesTheErrorReportAndFails()
+        public void FailuresWriteTheErrorReportAndFail()
         {
             Directory.Delete(source, true);
             var state = new Hashtable();
             Exception thrown = Assert.ThrowsAny<Exception>(() => InstallUtil(installer, state));
             Assert.Equal("Could not completely install Flash-Cards.", thrown.Message);
             Assert.False(state.Contains("DidRegisterCEAppMgr"));
-            string report = File.ReadAllText(ErrorReport);
-            Assert.Contains("Flash-Cards error at", report.Substring(reportBefore?.Length ?? 0));
+            string report = File.ReadAllText(ErrorReport).Substring(reportBefore?.Length ?? 0);
+            Assert.Contains("Flash-Cards error at", report);
+
+            // Uninstall of an app folder that holds a folder.
+            Directory.CreateDirectory(Path.Combine(appDir, "Backup"));
+            thrown = Assert.ThrowsAny<Exception>(() => InstallUtil(installer, new Hashtable(), uninstall: true));
+            Assert.Equal("Could not completely install Flash-Cards.", thrown.Message);
+            Assert.Contains("Terget Site", File.ReadAllText(ErrorReport).Substring(report.Length + (reportBefore?.Length ?? 0)));
         }
 
         public void Dispose()

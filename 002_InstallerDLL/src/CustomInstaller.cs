@@ -108,7 +108,7 @@ namespace InstallerDLL
                 try
                 {
                     RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH); // => sets appMgrKey
-                    if (appMgrKey != System.Convert.DBNull)
+                    if (appMgrKey != null)
                     {
                         try
                         {
@@ -121,6 +121,7 @@ namespace InstallerDLL
                         {
                             debugState = 0;
                         }
+                        appMgrKey.Close();
                     }
 
                     // The folder must exist before copying into it. CreateDirectory does nothing
@@ -172,10 +173,10 @@ namespace InstallerDLL
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
 
-                        if ((object)ex.InnerException != DBNull.Value)
+                        if (ex.InnerException != null)
                         {
                             FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception" });
-                            FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException });
+                            FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException.ToString() });
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
                         else
@@ -184,7 +185,7 @@ namespace InstallerDLL
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
 
-                        if ((object)ex.Message != DBNull.Value)
+                        if (ex.Message != null)
                         {
                             FileSystem.WriteLine(fileNumber, new object[] { ex.Message });
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
@@ -195,7 +196,7 @@ namespace InstallerDLL
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
 
-                        if ((object)ex.HelpLink != DBNull.Value)
+                        if (ex.HelpLink != null)
                         {
                             FileSystem.WriteLine(fileNumber, new object[] { "Help Link" });
                             FileSystem.WriteLine(fileNumber, new object[] { ex.HelpLink });
@@ -261,7 +262,7 @@ namespace InstallerDLL
             try
             {
                 RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH); // => sets appMgrKey
-                if (appMgrKey != System.Convert.DBNull)
+                if (appMgrKey != null)
                 {
                     try
                     {
@@ -271,6 +272,7 @@ namespace InstallerDLL
                     {
                         debugState = 0;
                     }
+                    appMgrKey.Close();
                 }
 
                 if (debugState == 1)
@@ -320,10 +322,10 @@ namespace InstallerDLL
                         FileSystem.WriteLine(fileNumber, new object[] { " " });
                     }
 
-                    if ((object)ex.InnerException != DBNull.Value)
+                    if (ex.InnerException != null)
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException });
+                        FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException.ToString() });
                         FileSystem.WriteLine(fileNumber, new object[] { " " });
                     }
                     else
@@ -332,7 +334,7 @@ namespace InstallerDLL
                         FileSystem.WriteLine(fileNumber, new object[] { " " });
                     }
 
-                    if ((object)ex.Message != DBNull.Value)
+                    if (ex.Message != null)
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { ex.Message });
                         FileSystem.WriteLine(fileNumber, new object[] { " " });
@@ -343,7 +345,7 @@ namespace InstallerDLL
                         FileSystem.WriteLine(fileNumber, new object[] { " " });
                     }
 
-                    if ((object)ex.HelpLink != DBNull.Value)
+                    if (ex.HelpLink != null)
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { "Help Link" });
                         FileSystem.WriteLine(fileNumber, new object[] { ex.HelpLink });
@@ -390,7 +392,7 @@ namespace InstallerDLL
                     if (!ex.TargetSite.Equals(DBNull.Value))
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { "Terget Site" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.TargetSite });
+                        FileSystem.WriteLine(fileNumber, new object[] { ex.TargetSite.ToString() });
                     }
                     else
                     {
