@@ -6,5 +6,5 @@ cd "$(dirname "$0")"
 dotnet build FlashCards.slnx
 packages=$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')
 MONO_IOMAP=all mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" \
-  001_FlashCardsWin32/Tests/bin/Debug/net48/FlashCardsWin32.Tests.dll \
-  002_InstallerDLL/Tests/bin/Debug/net48/InstallerDLL.Tests.dll -noshadow
+  FlashCardsWin32/Tests/bin/Debug/net48/FlashCardsWin32.Tests.dll \
+  InstallerDLL/Tests/bin/Debug/net48/InstallerDLL.Tests.dll -noshadow

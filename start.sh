@@ -8,4 +8,4 @@ bash "$here/stubs/registry.sh" HKCU 'Software\Microsoft\Windows\CurrentVersion\E
 # The device of the OpenNETCF stand-in: a folder with Flash-Cards' folder on it.
 export RAPI_DEVICE_FOLDER="${RAPI_DEVICE_FOLDER:-$HOME/Device}"
 mkdir -p "$RAPI_DEVICE_FOLDER/My Documents/Flash-Cards"
-MONO_IOMAP=all exec mono "$here/001_FlashCardsWin32/src/bin/Debug/net48/FlashCardsWin32.exe"
+MONO_IOMAP=all exec mono "$here/FlashCardsWin32/src/bin/Debug/net48/FlashCardsWin32.exe"
