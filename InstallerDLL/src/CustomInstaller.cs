@@ -1,14 +1,10 @@
-using global::System;
-using global::System.Collections.Generic;
-using global::System.ComponentModel;
-using global::System.Configuration.Install;
-using global::System.Diagnostics;
-using global::System.IO;
-using global::System.Runtime.CompilerServices;
-using global::System.Runtime.InteropServices;
-using global::Microsoft.VisualBasic;
-using global::Microsoft.VisualBasic.CompilerServices;
-using global::Microsoft.Win32;
+using System;
+using System.ComponentModel;
+using System.Configuration.Install;
+using System.Diagnostics;
+using System.IO;
+using Microsoft.VisualBasic;
+using Microsoft.Win32;
 
 
 namespace InstallerDLL
@@ -76,7 +72,7 @@ namespace InstallerDLL
         /// </summary>
         string GetAppInstallDirectory()
         {
-            RegistryKey syncKey = Registry.LocalMachine.OpenSubKey(ACTIVESYNC_INSTALL_PATH); // => sets syncKey
+            RegistryKey syncKey = Registry.LocalMachine.OpenSubKey(ACTIVESYNC_INSTALL_PATH);
             if(syncKey == null)
             {
                 Exception x = new Exception("ActiveSync is not installed.");
@@ -94,7 +90,7 @@ namespace InstallerDLL
         /// manager with the app's ini file. Any failure is appended to a log file and rethrown as a
         /// new exception.
         /// </summary>
-        private void CustomInstaller_BeforeInstall(System.Object sender, InstallEventArgs e)
+        private void CustomInstaller_BeforeInstall(object sender, InstallEventArgs e)
         {
             int debugState = 0;
 
@@ -107,7 +103,7 @@ namespace InstallerDLL
                 string ceAppMgrPath;
                 try
                 {
-                    RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH); // => sets appMgrKey
+                    RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH);
                     if (appMgrKey != null)
                     {
                         try
@@ -117,7 +113,7 @@ namespace InstallerDLL
                             // debug off.
                             debugState = (int)(appMgrKey.GetValue("ReportErrors"));
                         }
-                        catch (Exception exx)
+                        catch (Exception)
                         {
                             debugState = 0;
                         }
@@ -214,12 +210,12 @@ namespace InstallerDLL
                             System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                             while (enumerator.MoveNext())
                             {
-                                object obj = RuntimeHelpers.GetObjectValue(enumerator.Current);
+                                object obj = enumerator.Current;
                                 FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
                                 FileSystem.WriteLine(fileNumber, new object[] { " " });
                             }
                         }
-                        catch (Exception exStackTrace)
+                        catch (Exception)
                         {
                             FileSystem.WriteLine(fileNumber, new object[] { "null" });
                         }
@@ -254,21 +250,21 @@ namespace InstallerDLL
         /// Deletes the app folder's files and then the folder. Failures are logged and rethrown the
         /// same way as in install.
         /// </summary>
-        private void CustomInstaller_BeforeUninstall(System.Object sender, InstallEventArgs e)
+        private void CustomInstaller_BeforeUninstall(object sender, InstallEventArgs e)
         {
             int debugState = 0;
 
             string installDir = GetAppInstallDirectory();
             try
             {
-                RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH); // => sets appMgrKey
+                RegistryKey appMgrKey = Registry.LocalMachine.OpenSubKey(APPMGR_PATH);
                 if (appMgrKey != null)
                 {
                     try
                     {
                         debugState = (int)(appMgrKey.GetValue("ReportErrors"));
                     }
-                    catch (Exception exx)
+                    catch (Exception)
                     {
                         debugState = 0;
                     }
@@ -363,12 +359,12 @@ namespace InstallerDLL
                         System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                         while (enumerator.MoveNext())
                         {
-                            object obj = RuntimeHelpers.GetObjectValue(enumerator.Current);
+                            object obj = enumerator.Current;
                             FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
                     }
-                    catch (Exception exStackTrace)
+                    catch (Exception)
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { "null" });
                     }
@@ -379,12 +375,12 @@ namespace InstallerDLL
                         System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                         while (enumerator.MoveNext())
                         {
-                            object obj = RuntimeHelpers.GetObjectValue(enumerator.Current);
+                            object obj = enumerator.Current;
                             FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
                             FileSystem.WriteLine(fileNumber, new object[] { " " });
                         }
                     }
-                    catch (Exception exTargetSite)
+                    catch (Exception)
                     {
                         FileSystem.WriteLine(fileNumber, new object[] { "null" });
                     }
