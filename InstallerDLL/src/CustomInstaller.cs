@@ -75,10 +75,9 @@ namespace InstallerDLL
             RegistryKey syncKey = Registry.LocalMachine.OpenSubKey(ACTIVESYNC_INSTALL_PATH);
             if(syncKey == null)
             {
-                Exception x = new Exception("ActiveSync is not installed.");
-                throw x;
+                throw new Exception("ActiveSync is not installed.");
             }
-            string activeSyncDir = (string)(syncKey.GetValue(INSTALLED_DIR));
+            string activeSyncDir = (string)syncKey.GetValue(INSTALLED_DIR);
             string installDir = activeSyncDir + APP_SUBDIR;
             syncKey.Close();
 
@@ -111,7 +110,7 @@ namespace InstallerDLL
                             // ReportErrors set to 1 turns on debug behaviour. The cast throws when
                             // the value is absent or is not an int, and the catch then leaves
                             // debug off.
-                            debugState = (int)(appMgrKey.GetValue("ReportErrors"));
+                            debugState = (int)appMgrKey.GetValue("ReportErrors");
                         }
                         catch (Exception)
                         {
@@ -135,7 +134,7 @@ namespace InstallerDLL
                     // The default (unnamed) value of the App Paths key holds the manager's full
                     // executable path. A missing key or value makes these lines throw into the
                     // catch below.
-                    ceAppMgrPath = (string)(ceRegKey.GetValue(null));
+                    ceAppMgrPath = (string)ceRegKey.GetValue(null);
                     ceRegKey.Close();
 
                     string customIniFilePath = Path.Combine(installDir, CEAPPMGR_INI_FILE);
@@ -153,74 +152,73 @@ namespace InstallerDLL
                         // Append mode keeps earlier failures in the same file, each headed by its
                         // timestamp.
                         FileSystem.FileOpen(fileNumber, System.Environment.GetFolderPath(Environment.SpecialFolder.System) + @"\Flash-Cards OnBeforeInstall ERROR.txt", OpenMode.Append, OpenAccess.Write, OpenShare.Default);
-                        FileSystem.WriteLine(fileNumber, new object[] { "Flash-Cards error at " + System.DateTime.Now.ToString() + "." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Flash-Cards error at " + System.DateTime.Now.ToString() + ".");
+                        FileSystem.WriteLine(fileNumber, " ");
+                        FileSystem.WriteLine(fileNumber, " ");
 
-                        if (!ex.StackTrace.Equals(DBNull.Value))
+                        if (ex.StackTrace != null)
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Stack Trace" });
-                            FileSystem.WriteLine(fileNumber, new object[] { ex.StackTrace });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Stack Trace");
+                            FileSystem.WriteLine(fileNumber, ex.StackTrace);
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                         else
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Stack Trace is null." });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Stack Trace is null.");
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
 
                         if (ex.InnerException != null)
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception" });
-                            FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException.ToString() });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Inner Exception");
+                            FileSystem.WriteLine(fileNumber, ex.InnerException.ToString());
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                         else
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception is null." });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Inner Exception is null.");
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
 
                         if (ex.Message != null)
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { ex.Message });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, ex.Message);
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                         else
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Message is null." });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Message is null.");
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
 
                         if (ex.HelpLink != null)
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Help Link" });
-                            FileSystem.WriteLine(fileNumber, new object[] { ex.HelpLink });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Help Link");
+                            FileSystem.WriteLine(fileNumber, ex.HelpLink);
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                         else
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Help Link is null." });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, "Help Link is null.");
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
 
                         try
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "Data" });
+                            FileSystem.WriteLine(fileNumber, "Data");
                             System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                             while (enumerator.MoveNext())
                             {
-                                object obj = enumerator.Current;
-                                FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
-                                FileSystem.WriteLine(fileNumber, new object[] { " " });
+                                FileSystem.WriteLine(fileNumber, enumerator.Current.ToString());
+                                FileSystem.WriteLine(fileNumber, " ");
                             }
                         }
                         catch (Exception)
                         {
-                            FileSystem.WriteLine(fileNumber, new object[] { "null" });
+                            FileSystem.WriteLine(fileNumber, "null");
                         }
 
-                        FileSystem.FileClose(new int[] { fileNumber });
+                        FileSystem.FileClose(fileNumber);
                     }
                     catch (Exception ex2)
                     {
@@ -262,7 +260,7 @@ namespace InstallerDLL
                 {
                     try
                     {
-                        debugState = (int)(appMgrKey.GetValue("ReportErrors"));
+                        debugState = (int)appMgrKey.GetValue("ReportErrors");
                     }
                     catch (Exception)
                     {
@@ -302,101 +300,99 @@ namespace InstallerDLL
                     // Uninstall failures go to the same log file as install failures, told apart
                     // only by their content.
                     FileSystem.FileOpen(fileNumber, System.Environment.GetFolderPath(Environment.SpecialFolder.System) + @"\Flash-Cards OnBeforeInstall ERROR.txt", OpenMode.Append, OpenAccess.Write, OpenShare.Default);
-                    FileSystem.WriteLine(fileNumber, new object[] { "Flash-Cards error at " + System.DateTime.Now.ToString() + "." });
-                    FileSystem.WriteLine(fileNumber, new object[] { " " });
-                    FileSystem.WriteLine(fileNumber, new object[] { " " });
+                    FileSystem.WriteLine(fileNumber, "Flash-Cards error at " + System.DateTime.Now.ToString() + ".");
+                    FileSystem.WriteLine(fileNumber, " ");
+                    FileSystem.WriteLine(fileNumber, " ");
 
-                    if (!ex.StackTrace.Equals(DBNull.Value))
+                    if (ex.StackTrace != null)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Stack Trace" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.StackTrace });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Stack Trace");
+                        FileSystem.WriteLine(fileNumber, ex.StackTrace);
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
                     else
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Stack Trace is null." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Stack Trace is null.");
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
 
                     if (ex.InnerException != null)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.InnerException.ToString() });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Inner Exception");
+                        FileSystem.WriteLine(fileNumber, ex.InnerException.ToString());
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
                     else
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Inner Exception is null." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Inner Exception is null.");
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
 
                     if (ex.Message != null)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.Message });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, ex.Message);
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
                     else
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Message is null." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Message is null.");
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
 
                     if (ex.HelpLink != null)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Help Link" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.HelpLink });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Help Link");
+                        FileSystem.WriteLine(fileNumber, ex.HelpLink);
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
                     else
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Help Link is null." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Help Link is null.");
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
 
                     try
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Data" });
+                        FileSystem.WriteLine(fileNumber, "Data");
                         System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                         while (enumerator.MoveNext())
                         {
-                            object obj = enumerator.Current;
-                            FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, enumerator.Current.ToString());
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                     }
                     catch (Exception)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "null" });
+                        FileSystem.WriteLine(fileNumber, "null");
                     }
 
                     try
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Data" });
+                        FileSystem.WriteLine(fileNumber, "Data");
                         System.Collections.IDictionaryEnumerator enumerator = ex.Data.GetEnumerator();
                         while (enumerator.MoveNext())
                         {
-                            object obj = enumerator.Current;
-                            FileSystem.WriteLine(fileNumber, new object[] { obj.ToString() });
-                            FileSystem.WriteLine(fileNumber, new object[] { " " });
+                            FileSystem.WriteLine(fileNumber, enumerator.Current.ToString());
+                            FileSystem.WriteLine(fileNumber, " ");
                         }
                     }
                     catch (Exception)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "null" });
+                        FileSystem.WriteLine(fileNumber, "null");
                     }
 
-                    if (!ex.TargetSite.Equals(DBNull.Value))
+                    if (ex.TargetSite != null)
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Terget Site" });
-                        FileSystem.WriteLine(fileNumber, new object[] { ex.TargetSite.ToString() });
+                        FileSystem.WriteLine(fileNumber, "Terget Site");
+                        FileSystem.WriteLine(fileNumber, ex.TargetSite.ToString());
                     }
                     else
                     {
-                        FileSystem.WriteLine(fileNumber, new object[] { "Target Site is null." });
-                        FileSystem.WriteLine(fileNumber, new object[] { " " });
+                        FileSystem.WriteLine(fileNumber, "Target Site is null.");
+                        FileSystem.WriteLine(fileNumber, " ");
                     }
 
-                    FileSystem.FileClose(new int[] { fileNumber });
+                    FileSystem.FileClose(fileNumber);
                 }
                 catch (Exception ex2)
                 {
