@@ -79,7 +79,7 @@ Public Class CardDeck
     Private Sub RebuildIndex()
         For Each Child As Card In m_Deck
             Dim CID As New CardIndex
-            CID.Number = Convert.ToInt64(Index.Count.ToString.Clone)
+            CID.Number = Index.Count
             Index.Add(CID)
         Next
     End Sub

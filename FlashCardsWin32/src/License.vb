@@ -5,8 +5,7 @@ Public Class License
 
 
         Dim fs As New System.IO.StreamReader(Filename)
-        Dim Text As String = fs.ReadToEnd
-        LicenseText.Text = Text
+        LicenseText.Text = fs.ReadToEnd
         fs.Close()
         ' Put the caret at the start with nothing selected after loading the text.
         LicenseText.Select(0, 0)

@@ -1,5 +1,4 @@
 Imports OpenNETCF.Desktop.Communication
-Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Callers set m_rapi and Open before showing this form, then read Succeeded and File after it
 ''' closes. File is the name with .flcd, relative to \My Documents\Flash-Cards\ on the device.

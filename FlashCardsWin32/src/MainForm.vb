@@ -244,7 +244,7 @@ Public Class MainForm
     Function ReadText(ByVal Reader As XmlReader)
         ' GetAttribute gives Nothing when the element has no Text attribute, so a card field can
         ' end up Nothing.
-        Return CType(Reader.GetAttribute("Text"), String)
+        Return Reader.GetAttribute("Text")
     End Function
 
     ' ***************************************************************************
@@ -256,7 +256,7 @@ Public Class MainForm
             ' The file is parsed into a separate deck before the current one is touched. A file
             ' that fails to parse is reported by the outer Catch and leaves the current deck and
             ' FileNameSave as they were.
-            Dim NewDeck As New CardDeck
+            Dim NewDeck As CardDeck
             ' LoadXMLFile sets FileNameSave to the file read; a merge puts the deck's own back.
             Dim DeckFileName As String = FileNameSave
             NewDeck = LoadXMLFile(FileName)
@@ -269,9 +269,8 @@ Public Class MainForm
             End If
             ' Errors while merging are swallowed; cards appended before the failure stay in Deck.
             Try
-                Dim FirstCard As New Card
-                For Each FirstCard In NewDeck.Deck
-                    Deck.AddCard(Deck.Count, FirstCard)
+                For Each AddedCard As Card In NewDeck.Deck
+                    Deck.AddCard(Deck.Count, AddedCard)
                 Next
             Catch
             End Try
@@ -732,8 +731,8 @@ Public Class MainForm
         ' Labels the card one past the current count, e.g. "Q5" and "A5" in a four-card deck.
         Dim NewCardName As String = CStr(Deck.Count + 1)
         Dim NewCardOBJ As New Card
-        NewCardOBJ.Question = "Q" + NewCardName.Clone
-        NewCardOBJ.Answer = "A" + NewCardName.Clone
+        NewCardOBJ.Question = "Q" + NewCardName
+        NewCardOBJ.Answer = "A" + NewCardName
         ' The new card is inserted right after the current one. With no cards it becomes card 0,
         ' also when NoCards has left the index at -1.
         If Deck.Count > 0 Then
@@ -855,7 +854,7 @@ Public Class MainForm
     Private Sub About_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles About.Click
         'The About Box
         Dim MyAbout As New AboutBox
-        MyAbout.CodeCredits = "Uses OpenNETCF.Desktop.Communication.dll." + Chr(13) + Chr(10) + "Copyright ©2007 OpenNETCF Consulting, LLC. All rights reserved.  See OpenNetCF License.rtf for details"
+        MyAbout.CodeCredits = "Uses OpenNETCF.Desktop.Communication.dll." + vbCrLf + "Copyright ©2007 OpenNETCF Consulting, LLC. All rights reserved.  See OpenNetCF License.rtf for details"
         MyAbout.ShowDialog()
     End Sub
 
