@@ -1052,22 +1052,22 @@ Public Class MainForm
     Private Sub CopyToDesktop(ByVal StartOver As Boolean)
         DeviceConnect()
         If Me.m_rapi.Connected = False Then Return
-        Dim TheoForm As Load_Save_Device
-        TheoForm = New Load_Save_Device
-        TheoForm.Open = True
-        TheoForm.m_rapi = m_rapi
-        TheoForm.ShowDialog()
-        If TheoForm.Succeeded = True Then
-            If TheoForm.File = "" Then
+        Dim OpenDialog As Load_Save_Device
+        OpenDialog = New Load_Save_Device
+        OpenDialog.Open = True
+        OpenDialog.m_rapi = m_rapi
+        OpenDialog.ShowDialog()
+        If OpenDialog.Succeeded = True Then
+            If OpenDialog.File = "" Then
                 Return
             Else
                 ' The device file is copied to the temp folder and loaded, then the temp copy is
                 ' deleted.
-                m_rapi.CopyFileFromDevice(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File, "\My Documents\Flash-Cards\" & TheoForm.File, True)
-                LoadDeck(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File, StartOver)
-                System.IO.File.Delete(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File)
+                m_rapi.CopyFileFromDevice(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & OpenDialog.File, "\My Documents\Flash-Cards\" & OpenDialog.File, True)
+                LoadDeck(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & OpenDialog.File, StartOver)
+                System.IO.File.Delete(My.Computer.FileSystem.SpecialDirectories.Temp + "\" & OpenDialog.File)
                 ' A deck loaded from there has no file of its own, so Save asks for a name.
-                If FileNameSave = My.Computer.FileSystem.SpecialDirectories.Temp + "\" & TheoForm.File Then FileNameSave = ""
+                If FileNameSave = My.Computer.FileSystem.SpecialDirectories.Temp + "\" & OpenDialog.File Then FileNameSave = ""
             End If
         End If
     End Sub
